@@ -30,7 +30,7 @@ Public Class CG
     Private Declare Function GetVolumeInformation Lib "kernel32" Alias _
     "GetVolumeInformationA" (ByVal lpRootPathName As String, _
     ByVal lpVolumeNameBuffer As String, ByVal nVolumeNameSize As Integer, _
-    lpVolumeSerialNumber As Integer, ByVal lpMaximumComponentLength As Integer, _
+    ByRef lpVolumeSerialNumber As Integer, ByVal lpMaximumComponentLength As Integer, _
     ByVal lpFileSystemFlags As Integer, ByVal lpFileSystemNameBuffer As String, _
     ByVal nFileSystemNameSize As Integer) As Integer
 
@@ -86,6 +86,11 @@ Public Class CG
         End If
     End Sub
 
+
+    ''' <summary>The part of sPfad after the last sTrenner; the whole string where there is none.</summary>
+    Public Shared Function GetFile(ByVal sPfad As String, ByVal sTrenner As String) As String
+        Return Mid(sPfad, InStrRev(sPfad, sTrenner) + 1)
+    End Function
 
     Public Shared Function CreateRC() As String
         Dim s As New StringBuilder
