@@ -17,6 +17,9 @@ Public Class CMidi
     Private Shared h_MidiOut As IntPtr = IntPtr.Zero
     ' Kept here while the input is open, so the collector does not take the callback.
     Private Shared cb_MidiIn As MidiInProc
+    ' Created on the thread that opens the input; the callback hands each message to that thread,
+    ' since the receivers update controls.
+    Private Shared ctl_Empfang As Control
 
     Private Const CALLBACK_FUNCTION As Integer = &H30000
     Private Const MIM_DATA As Integer = &H3C3
@@ -90,6 +93,9 @@ Public Class CMidi
         midiInClose()
         If index < 0 Then Exit Sub
         cb_MidiIn = AddressOf MidiInCallback
+        ctl_Empfang = New Control
+        ctl_Empfang.CreateControl()
+        If Not ctl_Empfang.IsHandleCreated Then ctl_Empfang.Handle.ToInt64()
         If api_midiInOpen(h_MidiIn, index, cb_MidiIn, IntPtr.Zero, CALLBACK_FUNCTION) <> 0 Then
             h_MidiIn = IntPtr.Zero
         Else
@@ -108,6 +114,7 @@ Public Class CMidi
         midiInStop(h_MidiIn)
         api_midiInClose(h_MidiIn)
         h_MidiIn = IntPtr.Zero
+        ctl_Empfang.Dispose()
     End Sub
 
     Public Shared Sub midiOutClose()
@@ -148,6 +155,6 @@ Public Class CMidi
     Private Shared Sub MidiInCallback(ByVal hMidiIn As IntPtr, ByVal wMsg As Integer, ByVal dwInstance As IntPtr, ByVal dwParam1 As IntPtr, ByVal dwParam2 As IntPtr)
         If wMsg <> MIM_DATA Or del_MidiIn Is Nothing Then Exit Sub
         Dim iMsg As Long = dwParam1.ToInt64
-        del_MidiIn(New Byte() {iMsg And &HFF, (iMsg >> 8) And &HFF, (iMsg >> 16) And &HFF}, -2)
+        ctl_Empfang.BeginInvoke(del_MidiIn, New Byte() {iMsg And &HFF, (iMsg >> 8) And &HFF, (iMsg >> 16) And &HFF}, -2S)
     End Sub
 End Class

@@ -29,9 +29,11 @@ Public Module Gui
         Return f
     End Function
 
+    ''' <summary>Closes the form and detaches it from CadenzoDLL's shared events.</summary>
     Public Sub CloseMain(ByVal f As FrmMain)
         f.Close()
         f.Dispose()
+        f.CaDLL1 = Nothing
         Pump(50)
     End Sub
 
