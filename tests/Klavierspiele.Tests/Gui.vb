@@ -100,7 +100,14 @@ Public Class Dialogs
                 handled.Add(f)
                 Dim fi As FieldInfo = f.GetType.GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
                 Seen.Add(f.Text & ": " & If(fi Is Nothing, f.GetType.Name, CStr(fi.GetValue(f))))
-                Answer(f)
+                ' Posted, so that the timer goes on while the answer opens a dialog of its own.
+                f.BeginInvoke(New Action(Sub()
+                                             Try
+                                                 Answer(f)
+                                             Catch ex As Exception
+                                                 Seen.Add("Error in answer: " & ex.ToString)
+                                             End Try
+                                         End Sub))
             End If
         Next
     End Sub
