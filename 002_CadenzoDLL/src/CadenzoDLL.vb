@@ -312,7 +312,7 @@ Public Class CadenzoDLL
     ''' 0 or 1 would read back as off or armed.
     ''' </summary>
     Private Function CheckIfStopTonPressed(ByVal bytes() As Byte) As Boolean
-        If CG.i_StopTon > 0 AndAlso (bytes(0) >= 144 And bytes(0) <= 159) Then
+        If CG.i_StopTon > 0 AndAlso GetMidiStatus(bytes) = 1 Then
             If CG.i_StopTon = 1 Then
                 CG.i_StopTon = bytes(1)
             ElseIf CG.i_StopTon = bytes(1) Then

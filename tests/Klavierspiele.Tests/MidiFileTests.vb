@@ -4,7 +4,7 @@ Public Class MidiFileTests
     ''' Format 1, PPQN 96: track 1 holds tempo (250000 µs, 240 bpm), copyright and a note-on on
     ''' channel 1 at 60; track 2 notes at 0 and 48 (running status), a program change and a note-off.
     ''' </summary>
-    Private Shared Function Format1File() As Byte()
+    Friend Shared Function Format1File() As Byte()
         Dim head As Byte() = {&H4D, &H54, &H68, &H64, 0, 0, 0, 6, 0, 1, 0, 2, 0, 96}
         Dim t1 As Byte() = {0, &HFF, &H51, 3, &H3, &HD0, &H90, 0, &HFF, 2, 3, &H28, &H63, &H29, 60, &H91, &H40, &H50, 0, &HFF, &H2F, 0}
         Dim t2 As Byte() = {0, &H90, &H3C, &H64, 48, &H3E, &H64, 48, &HC0, 5, 0, &H80, &H3C, 0, 0, &HFF, &H2F, 0}
