@@ -388,9 +388,9 @@ NaechstesElement:
             eNote = tMidi.Track(iTrack).Item(jCount0)
             delta += eNote.DeltaTime
             If UBound(eNote.Data) = 2 Then
-                ' Only three-byte channel messages write a delta; the deltas of all other events
-                ' add up into the next written one, so total time is kept.
-                If eNote.Data(0) >= &H80 And eNote.Data(0) <= &HEF Then
+                ' Only the events written below (note off/on, control change) write a delta; the deltas
+                ' of all other events add up into the next written one, so total time is kept.
+                If eNote.Data(0) >= &H80 And eNote.Data(0) <= &H9F Or eNote.Data(0) >= &HB0 And eNote.Data(0) <= &HBF Then
                     stbr.Append(GetDeltaTime(CInt(delta / miniPPQN)))
                     delta = 0
                 End If

@@ -90,16 +90,20 @@ Public Class MidiFileTests
     End Sub
 
     <Fact>
-    Public Sub MidiTextRoundTripKeepsTheNotes()
+    Public Sub MidiTextRoundTripKeepsTheNotesAlsoAfterAProgramChange()
         Dim mf As New MidiFile2
         mf.AddNote(60, 100, 0)
         mf.AddNote(60, 0, 480)
+        ' A program change is not written; its delta adds up into the next note.
+        mf.tMidi.Track(0).Add(New MidiFile.MidiElementeType(240, New Byte() {&HC0, 5, 0}))
         mf.AddNote(67, 80, 0)
         mf.AddNote(67, 0, 960)
         Dim mtf As String = mf.GetMidiText
         Assert.StartsWith("MTF1783C", mtf)
-        Dim back As New MidiFile2(mtf)
-        Assert.Equal(Events(mf).Select(Function(s) s.Split(":"c)(1)), Events(back).Select(Function(s) s.Split(":"c)(1)))
-        Assert.Equal({0, 120, 0, 240}, back.tMidi.Track(0).Select(Function(e) e.DeltaTime).ToArray)
+        Using d As New Dialogs
+            Dim back As New MidiFile2(mtf)
+            Assert.Empty(d.Seen)
+            Assert.Equal({"0:90-3C-64", "120:90-3C-00", "60:90-43-50", "240:90-43-00"}, Events(back))
+        End Using
     End Sub
 End Class
