@@ -2,8 +2,8 @@ Public Class StartTests
 
     <Fact>
     Public Sub ProgramStartShowsMainWindowInDemoModeAndSavesDevicesOnClose()
-        Dim app As New Klavierspiele.My.MyApplication
         Dim tabs As Integer = 0
+        Dim scoreDrawn As Boolean = False
         Dim outDevs As String = ""
         Dim main As FrmMain = Nothing
         Dim tmr As New Timer With {.Interval = 50, .Enabled = True}
@@ -15,13 +15,20 @@ Public Class StartTests
                                  tabs = f.TabControl1.TabCount
                                  outDevs = String.Join(",", f.CaDLL1.tscboMidiOutDevs.Items.Cast(Of String))
                                  Assert.True(CMidi.MidiOutAktiv And CMidi.MidiInAktiv)
+                                 ' Game 1's score box draws its text (dark pixels on its light background).
+                                 Using bmp As New Bitmap(f.lblScore1.Width, f.lblScore1.Height)
+                                     f.lblScore1.DrawToBitmap(bmp, New Rectangle(Point.Empty, bmp.Size))
+                                     scoreDrawn = Enumerable.Range(0, bmp.Width * bmp.Height).Any(Function(i) bmp.GetPixel(i Mod bmp.Width, i \ bmp.Width).GetBrightness < 0.3)
+                                 End Using
                                  f.Close()
                              End Sub
-        app.Run(New String() {})
+        ' The Main that the compiler generates for the VB application framework, as Mono runs it.
+        Klavierspiele.My.MyApplication.Main(New String() {})
         tmr.Dispose()
         main.CaDLL1 = Nothing
 
         Assert.Equal(4, tabs)
+        Assert.True(scoreDrawn, "game 1's score box shows no text")
         Assert.Equal("Stand-in Synthesizer", outDevs)
         Assert.Equal("Klavierspiele", CG.ProgName)
         Assert.Equal("KLTR", CG.SWC)
