@@ -141,6 +141,7 @@ Public Class CadenzoDLL
         sText = Mid(sNotenNamen, iTaste Mod 12 + 1, 1)
 
         g.DrawString(sText, Font, Brushes.Chocolate, 8, 75)
+        g.Dispose()
     End Sub
     
     ''' <summary>
@@ -713,16 +714,17 @@ Public Class CadenzoDLL
     End Sub
 
     Public Sub SetNewMidiFileInstance(Optional ByVal sPfad As String = "")
-        If sPfad = "" Then
-            CG.cMF = New MidiFile2()
-        Else
-            CG.cMF = New MidiFile2(sPfad)
-        End If
+        ' The instance being replaced stops feeding notes; before the first one there is none.
         Try
             RemoveHandler CG.cMF.Midi_Out, AddressOf MusicRecived
         Catch ex As Exception
 
         End Try
+        If sPfad = "" Then
+            CG.cMF = New MidiFile2()
+        Else
+            CG.cMF = New MidiFile2(sPfad)
+        End If
         AddHandler CG.cMF.Midi_Out, AddressOf MusicRecived
     End Sub
 

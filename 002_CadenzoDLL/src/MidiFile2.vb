@@ -95,7 +95,8 @@ Public Class MidiFile2
         'Die Übertragung der Nachrichten muss somit von extern realisiert werden.
         Try
             ' A call during playback clears IsPlaying, which stops the running playback; the
-            ' exception is swallowed by the empty Catch below.
+            ' exception is swallowed by the empty Catch below. IsPlaying is cleared again when
+            ' playback ends, at the end of the track or on an error.
             If tMidi.IsPlaying = True Then
                 tMidi.IsPlaying = False
                 Throw New Exception("Music is allready playing")
@@ -137,10 +138,12 @@ Public Class MidiFile2
                     Select Case MidiData(0)
                         Case 128 To 143
                             ' Transposition changes only the cloned bytes, so the stored track
-                            ' keeps its original notes.
+                            ' keeps its original notes; a note it moves out of 0 to 127 is left out.
+                            If MidiData(1) + i_Transpose < 0 Or MidiData(1) + i_Transpose > 127 Then GoTo NaechstesElement
                             MidiData(1) += i_Transpose
                             RaiseEvent Ton_Out(MidiData(1), 0, ObjClone.Kanal)
                         Case 144 To 159
+                            If MidiData(1) + i_Transpose < 0 Or MidiData(1) + i_Transpose > 127 Then GoTo NaechstesElement
                             MidiData(1) += i_Transpose
                             RaiseEvent Ton_Out(MidiData(1), MidiData(2), ObjClone.Kanal)
                     End Select
@@ -151,6 +154,8 @@ NaechstesElement:
                 tMidi.TicksVerstrichen += ObjClone.DeltaTime
             Next
         Catch ex As Exception
+        Finally
+            tMidi.IsPlaying = False
         End Try
     End Sub
 
@@ -187,14 +192,14 @@ NaechstesElement:
 
             For jCount As Integer = 0 To tMidi.Track(TrackNr).Count - 1
                 Dim ObjClone As MidiElementeType = tMidi.Track(TrackNr).Item(jCount)
-                HatNote = (ObjClone.Data(0) >= 128 And ObjClone.Data(0) <= 143) Or (ObjClone.Data(0) >= 144 And ObjClone.Data(0) <= 159 And ObjClone.Data(2) = 0)
+                HatNote = (ObjClone.Data(0) >= 128 And ObjClone.Data(0) <= 143) Or (ObjClone.Data(0) >= 144 AndAlso ObjClone.Data(0) <= 159 AndAlso ObjClone.Data(2) = 0)
                 If HatNote Then
-                    ' Each note end gets the fixed delta and every other event gets delta 0 with
-                    ' its third byte set to 100, so all notes last the given ticks and sound at
+                    ' Each note end gets the fixed delta and every other event gets delta 0, a
+                    ' note-on also velocity 100, so all notes last the given ticks and sound at
                     ' velocity 100.
                     tMidi.Track(TrackNr).Item(jCount) = New MidiElementeType(ticks, ObjClone.Data)
                 Else
-                    ObjClone.Data(2) = 100
+                    If ObjClone.Data(0) >= 144 And ObjClone.Data(0) <= 159 Then ObjClone.Data(2) = 100
                     tMidi.Track(TrackNr).Item(jCount) = New MidiElementeType(0, ObjClone.Data)
                 End If
             Next
@@ -206,7 +211,8 @@ NaechstesElement:
 
     Default Public Property ChannelAktiv(ByVal iKanal As Short) As Boolean
         Get
-            ' Needs dic_Channel, which exists only after GetAllChannels has run.
+            ' dic_Channel exists only after GetAllChannels has run.
+            If IsNothing(dic_Channel) Then Return False
             If dic_Channel.ContainsKey(iKanal) = False Then Return False
             Return dic_Channel(iKanal).Aktiv
         End Get
@@ -214,19 +220,22 @@ NaechstesElement:
             If IsNothing(dic_Channel) Then Exit Property
             If dic_Channel.ContainsKey(iKanal) Then
                 Dim channeldetail = dic_Channel(iKanal)
-                ' Rebuilding the entry sets NotenAnz back to 0.
-                dic_Channel(iKanal) = New ChannelDetailType(value, channeldetail.InstrumentNr)
+                ' The structure is a copy that is written back, so NotenAnz is kept.
+                channeldetail.Aktiv = value
+                dic_Channel(iKanal) = channeldetail
             End If
         End Set
     End Property
     Public ReadOnly Property ChannelInstrumentNr(ByVal iKanal As Short) As Short
         Get
+            If IsNothing(dic_Channel) Then Return 0
             If dic_Channel.ContainsKey(iKanal) = False Then Return 0
             Return dic_Channel(iKanal).InstrumentNr
         End Get
     End Property
     Public ReadOnly Property ChannelAnzahlNoten(ByVal iKanal As Short) As Integer
         Get
+            If IsNothing(dic_Channel) Then Return 0
             If dic_Channel.ContainsKey(iKanal) = False Then Return 0
             Return dic_Channel(iKanal).NotenAnz
         End Get
@@ -237,9 +246,12 @@ NaechstesElement:
             dic_Channel.Add(iKanalNr, New ChannelDetailType(True, iInstrumentNr))
         End If
 
-        ' Only the first program change per channel is kept; replacing the entry also sets
-        ' NotenAnz back to 0.
-        If iInstrumentNr > -1 And dic_Channel(iKanalNr).InstrumentNr = -1 Then dic_Channel(iKanalNr) = New ChannelDetailType(True, iInstrumentNr)
+        ' Only the first program change per channel is kept; the notes counted so far stay.
+        If iInstrumentNr > -1 And dic_Channel(iKanalNr).InstrumentNr = -1 Then
+            channeldetail = dic_Channel(iKanalNr)
+            channeldetail.InstrumentNr = iInstrumentNr
+            dic_Channel(iKanalNr) = channeldetail
+        End If
 
         If Note Then
             channeldetail = dic_Channel(iKanalNr)
@@ -268,7 +280,8 @@ NaechstesElement:
                         Case 192 To 207
                             AddToDic(ObjClone.Kanal, ObjClone.Data(1))
                         Case 144 To 159
-                            AddToDic(ObjClone.Kanal, , True)
+                            ' A note-on with velocity 0 ends a note and is not counted.
+                            If ObjClone.Data(2) > 0 Then AddToDic(ObjClone.Kanal, , True)
                     End Select
                 End If
             Next
@@ -302,7 +315,7 @@ NaechstesElement:
                 Dim iStartTicks As Integer
                 Dim iTicks As Integer
                 Dim midiDaten() As Byte
-                Dim anzZeichen As Short
+                Dim anzZeichen As Integer
 
                 MusicReset()
                 ' Trims trailing characters outside MTFENC, such as line breaks, so they are not
@@ -316,7 +329,7 @@ NaechstesElement:
                 tMidi.TicksPerSecond = tMidi.PPQN * 2
                 Dim iNoteBasis As Short = Val("&h" & Mid(sMTF, 7, 2))
                 i_TonBasisPos = iNoteBasis
-                Dim showPos As Short = 9
+                Dim showPos As Integer = 9
                 Dim j As Integer
                 Dim k As Short
                 Dim l As Short
@@ -411,7 +424,7 @@ NaechstesElement:
 
     End Function
     Private Function RemoveBadEnd(ByVal sMTF As String)
-        Dim i As Short
+        Dim i As Integer
         i = Len(sMTF)
         While i >= 0
             If MTFENC.Contains(Mid(sMTF, i, 1)) Then
@@ -426,9 +439,10 @@ NaechstesElement:
             Return Mid(MTFENC, dt + 1, 1)
         End If
         ' Deltas above 25 use two characters; for 100, gr = 1 gives index 37 and 100 Mod 62 = 38
-        ' gives index 38, which LoadMidiText reads back as 1 * 62 + 38.
+        ' gives index 38, which LoadMidiText reads back as 1 * 62 + 38. The largest is index 64
+        ' then 61, (64 - 36) * 62 + 61 = 1797; longer deltas are cut to that.
+        If dt > 1797 Then dt = 1797
         Dim gr As Short = Int(dt / 62)
-        If gr > 35 Then gr = 35
         Dim kl As Short = Int(dt Mod 62)
         Return Mid(MTFENC, gr + 1 + 36, 1) & Mid(MTFENC, kl + 1, 1)
     End Function

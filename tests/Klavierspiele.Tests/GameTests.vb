@@ -274,9 +274,15 @@ Public Class GameTests
             CG.cMF.AddNote(60, 90, 7)
             CG.cMF.AddNote(60, 0, 333)
             CG.cMF.tMidi.Track(0).Add(New MidiFile.MidiElementeType(5, New Byte() {&H80, 62, 0}))
+            ' A sustain off and a program change of two bytes keep their data.
+            CG.cMF.tMidi.Track(0).Add(New MidiFile.MidiElementeType(5, New Byte() {&HB0, 64, 0}))
+            CG.cMF.tMidi.Track(0).Add(New MidiFile.MidiElementeType(5, New Byte() {&HC0, 5}))
             f.TabControl1.SelectedIndex = 3
-            f.btnQuantisieren.PerformClick()
-            Assert.Equal({"0:90-3C-64", "250:90-3C-00", "250:80-3E-00"}, CG.cMF.tMidi.Track(0).Select(Function(e) e.DeltaTime & ":" & BitConverter.ToString(e.Data)))
+            Using d As New Dialogs
+                f.btnQuantisieren.PerformClick()
+                Assert.Empty(d.Seen)
+            End Using
+            Assert.Equal({"0:90-3C-64", "250:90-3C-00", "250:80-3E-00", "0:B0-40-00", "0:C0-05"}, CG.cMF.tMidi.Track(0).Select(Function(e) e.DeltaTime & ":" & BitConverter.ToString(e.Data)))
         Finally
             CloseMain(f)
         End Try

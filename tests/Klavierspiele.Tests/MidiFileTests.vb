@@ -70,6 +70,19 @@ Public Class MidiFileTests
         mf.MusicPlay(0, 0)
         Assert.Equal({"90-3C-64/0", "90-3C-00/0"}, sent)
         Assert.InRange(sw.ElapsedMilliseconds, 80, 1000)
+        ' Played to its end, the music plays again at the next call.
+        Assert.False(mf.IsPlaying)
+        mf.MusicPlay(0, 0)
+        Assert.Equal(4, sent.Count)
+    End Sub
+
+    <Fact>
+    Public Sub ChannelsCountANoteOnceWhenItEndsWithVelocityZero()
+        Dim mf As New MidiFile2
+        mf.AddNote(60, 100, 0)
+        mf.AddNote(60, 0, 96)
+        Assert.Equal({0S}, mf.GetAllChannels)
+        Assert.Equal(1, mf.ChannelAnzahlNoten(0))
     End Sub
 
     <Fact>
@@ -98,12 +111,14 @@ Public Class MidiFileTests
         mf.tMidi.Track(0).Add(New MidiFile.MidiElementeType(240, New Byte() {&HC0, 5, 0}))
         mf.AddNote(67, 80, 0)
         mf.AddNote(67, 0, 960)
+        ' A pause longer than two characters hold is cut to the longest, 1797.
+        mf.AddNote(72, 100, 8000)
         Dim mtf As String = mf.GetMidiText
         Assert.StartsWith("MTF1783C", mtf)
         Using d As New Dialogs
             Dim back As New MidiFile2(mtf)
             Assert.Empty(d.Seen)
-            Assert.Equal({"0:90-3C-64", "120:90-3C-00", "60:90-43-50", "240:90-43-00"}, Events(back))
+            Assert.Equal({"0:90-3C-64", "120:90-3C-00", "60:90-43-50", "240:90-43-00", "1797:90-48-64"}, Events(back))
         End Using
     End Sub
 End Class
