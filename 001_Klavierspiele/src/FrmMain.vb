@@ -206,6 +206,12 @@ Public Class FrmMain
         i_velocity = CShort(cboRhythmus.SelectedIndex)
 
         i_plus = 0
+        ' Counts the tones the range allows; with fewer than three, a later tone cannot differ from
+        ' both the first tone and its predecessor.
+        Dim i_erlaubt As Short = 0
+        For t As Integer = i_startton To i_startton + i_ctone
+            If bg_schwarztasten Or Choose(t Mod 12 + 1, 1, 2, 1, 2, 1, 1, 2, 1, 2, 1, 2, 1) = 1 Then i_erlaubt += 1S
+        Next t
         For i As Integer = 1 To tonanz
             Dim i_tonovor As Short = i_ton
             Dim bg_ok As Boolean
@@ -224,8 +230,9 @@ Public Class FrmMain
                 End If
                 ' i_plus stays 0 unless ohnetonwiederholung is set, and then it holds the first
                 ' tone. Tones start at 60, so this check never fires for the first tone. Later
-                ' tones may neither equal the first tone nor repeat their predecessor.
-                If ohnetonwiederholung And i_ton = i_plus Then 'darf nicht identisch wie schon mal gespielt
+                ' tones may neither equal the first tone, where the range allows three tones or
+                ' more, nor repeat their predecessor.
+                If ohnetonwiederholung And i_erlaubt > 2 And i_ton = i_plus Then 'darf nicht identisch wie schon mal gespielt
                     bg_ok = False
                 End If
 
@@ -341,8 +348,9 @@ Public Class FrmMain
                 End If
             Next nachtyp
             ' deltaproz is smallest over largest delta in per mille, and 1000 means perfectly
-            ' even. For example, deltas 120 and 80 give 667 and a deltadif of 40.
-            deltaproz = CInt(1000 * (i_maxDelta / i_minDelta))
+            ' even. For example, deltas 120 and 80 give 667 and a deltadif of 40. Without a largest
+            ' delta above 0 it stays as it is.
+            If i_minDelta > 0 Then deltaproz = CInt(1000 * (i_maxDelta / i_minDelta))
             deltadif = i_minDelta - i_maxDelta
             velodif = CShort(i_minVeloDif - i_maxVeloDif)
         Catch ex As Exception
@@ -443,10 +451,11 @@ Public Class FrmMain
         Dim i_scorenoten As Integer = i_anzahl * 5 'punkte für gespielte noten
         Dim i_zusatz_zeit As Short = 0
         ' The tempo bonus needs either an evenness above 750 per mille or a spread of less than
-        ' 200 between the extreme deltas.
-        If deltaproz > 750 Or deltadif < 200 Then i_zusatz_zeit = 50
+        ' 200 between the extreme deltas. Both bonuses are measured from the second counted note
+        ' on, so they need two counted notes.
+        If i_anzahl > 1 And (deltaproz > 750 Or deltadif < 200) Then i_zusatz_zeit = 50
         Dim i_zusatz_lautst As Short = 0
-        If velodif < 30 Then i_zusatz_lautst = 5
+        If i_anzahl > 1 And velodif < 30 Then i_zusatz_lautst = 5
 
         Dim i_scorenew As Integer = i_scoreold + i_scorenoten + i_zusatz_zeit + i_zusatz_lautst
         If i_scorenew > Val(lblHigh3.Text) Then
@@ -561,6 +570,8 @@ Public Class FrmMain
                 Spiel3_Los()
 
         End Select
+        ' No game runs on the settings tab or without music for game 3.
+        If i_AktSpiel = 0 Then btnStartStop.Text = "Start"
     End Sub
 
 

@@ -79,6 +79,18 @@ Public Class GameTests
                 Assert.NotSame(melody, CG.cMF)
                 Assert.Equal(3, NotesOn.Length)
             End Using
+
+            ' A range with only c and d still gives three tones, none the same as its predecessor.
+            f.cboTonUmfang.Text = "2"
+            f.chkSchwarzeTasten.Checked = False
+            f.CaDLL1.SetNewMidiFileInstance("")
+            Dim worker As New Threading.Thread(Sub() CallPrivate(f, "MelodieCreate", 3S, False, True)) With {.IsBackground = True}
+            worker.Start()
+            Assert.True(worker.Join(5000), "no melody within 5 s")
+            Dim few As Integer() = NotesOn()
+            Assert.Equal(3, few.Length)
+            Assert.All(few, Sub(t) Assert.Contains(t, {60, 62}))
+            Assert.True(few(0) <> few(1) And few(1) <> few(2), String.Join(",", few))
         Finally
             CloseMain(f)
         End Try
@@ -207,6 +219,17 @@ Public Class GameTests
             Assert.StartsWith(Now.ToString.Substring(0, 10), f.txtSpiel3.Text)
             Assert.Contains("gleichmäßiges Tempo: 0" & Environment.NewLine & "Zusatzpunkte für gleichmäßigen Anschlag: 0" & Environment.NewLine & "Ergibt eine Gesamtpunktzahl von: 115", f.txtSpiel3.Text)
             Assert.Equal("170", f.lblHigh3.Text)
+
+            ' One counted note earns no bonus; with no delta above 0 the spread decides.
+            Using d As New Dialogs
+                CG.li_Gespielt = New List(Of CG.NachspielTyp) From {New CG.NachspielTyp(60, 40, 0)}
+                CallPrivate(f, "Spiel3_Auswertung")
+                Assert.Contains("gleichmäßiges Tempo: 0" & Environment.NewLine & "Zusatzpunkte für gleichmäßigen Anschlag: 0" & Environment.NewLine & "Ergibt eine Gesamtpunktzahl von: 105", f.txtSpiel3.Text)
+                CG.li_Gespielt = New List(Of CG.NachspielTyp) From {New CG.NachspielTyp(60, 0, 0), New CG.NachspielTyp(62, -300, 0), New CG.NachspielTyp(64, 0, 0)}
+                CallPrivate(f, "Spiel3_Auswertung")
+                Assert.Contains("gleichmäßiges Tempo: 0" & Environment.NewLine & "Zusatzpunkte für gleichmäßigen Anschlag: 5" & Environment.NewLine & "Ergibt eine Gesamtpunktzahl von: 120", f.txtSpiel3.Text)
+                Assert.Empty(d.Seen)
+            End Using
         Finally
             CloseMain(f)
         End Try
