@@ -4,8 +4,8 @@
 set -euo pipefail
 cd "$(dirname "$0")"
 bash stubs/build.sh
-dotnet build 001_Klavierspiele/src -c Release -nologo -v q
-bin=001_Klavierspiele/src/bin/Release/net48
+dotnet build Klavierspiele -c Release -nologo -v q
+bin=Klavierspiele/bin/Release/net48
 cp stubs/Klavierspiele.exe.config "$bin/"
 export LD_LIBRARY_PATH=$PWD/stubs/bin MONO_IOMAP=all
 export WINMM_STUB_OUT=${WINMM_STUB_OUT:-$PWD/stubs/bin/synth.txt}
