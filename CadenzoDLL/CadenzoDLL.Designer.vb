@@ -49,7 +49,7 @@ Partial Class CadenzoDLL
         Me.ToolStripButton1 = New System.Windows.Forms.ToolStripButton
         Me.ToolStripButton2 = New System.Windows.Forms.ToolStripButton
         Me.tsBtnStop = New System.Windows.Forms.ToolStripButton
-        Me.tsptnPlay = New System.Windows.Forms.ToolStripButton
+        Me.tsBtnPlay = New System.Windows.Forms.ToolStripButton
         Me.tsBtnPause = New System.Windows.Forms.ToolStripButton
         Me.tsBtnRecord = New System.Windows.Forms.ToolStripButton
         Me.pnlKlavier.SuspendLayout()
@@ -166,7 +166,7 @@ Partial Class CadenzoDLL
         'tlstrpKlavier
         '
         Me.tlstrpKlavier.AccessibleRole = System.Windows.Forms.AccessibleRole.None
-        Me.tlstrpKlavier.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tsbtnNotenAnzeigen, Me.ToolStripSeparator1, Me.tsbtnStatus, Me.ToolStripSeparator2, Me.tsbtnMidiInAktiv, Me.tscboMidiInDevs, Me.tslblPedalLinks, Me.tslblPedalMitte, Me.tslblPedalRechts, Me.ToolStripSeparator3, Me.tsbtnMidiOutAktiv, Me.tscboMidiOutDevs, Me.tscboMidiOutInstruments, Me.ToolStripSeparator4, Me.tsBtnHelp, Me.ToolStripButton1, Me.ToolStripButton2, Me.tsBtnStop, Me.tsptnPlay, Me.tsBtnPause, Me.tsBtnRecord})
+        Me.tlstrpKlavier.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tsbtnNotenAnzeigen, Me.ToolStripSeparator1, Me.tsbtnStatus, Me.ToolStripSeparator2, Me.tsbtnMidiInAktiv, Me.tscboMidiInDevs, Me.tslblPedalLinks, Me.tslblPedalMitte, Me.tslblPedalRechts, Me.ToolStripSeparator3, Me.tsbtnMidiOutAktiv, Me.tscboMidiOutDevs, Me.tscboMidiOutInstruments, Me.ToolStripSeparator4, Me.tsBtnHelp, Me.ToolStripButton1, Me.ToolStripButton2, Me.tsBtnStop, Me.tsBtnPlay, Me.tsBtnPause, Me.tsBtnRecord})
         Me.tlstrpKlavier.Location = New System.Drawing.Point(0, 0)
         Me.tlstrpKlavier.Name = "tlstrpKlavier"
         Me.tlstrpKlavier.Size = New System.Drawing.Size(816, 25)
@@ -322,15 +322,15 @@ Partial Class CadenzoDLL
         Me.tsBtnStop.Text = "ToolStripButton2"
         Me.tsBtnStop.Visible = False
         '
-        'tsptnPlay
+        'tsBtnPlay
         '
-        Me.tsptnPlay.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.tsptnPlay.Image = CType(resources.GetObject("tsptnPlay.Image"), System.Drawing.Image)
-        Me.tsptnPlay.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.tsptnPlay.Name = "tsptnPlay"
-        Me.tsptnPlay.Size = New System.Drawing.Size(23, 20)
-        Me.tsptnPlay.Text = "ToolStripButton3"
-        Me.tsptnPlay.Visible = False
+        Me.tsBtnPlay.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.tsBtnPlay.Image = CType(resources.GetObject("tsBtnPlay.Image"), System.Drawing.Image)
+        Me.tsBtnPlay.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.tsBtnPlay.Name = "tsBtnPlay"
+        Me.tsBtnPlay.Size = New System.Drawing.Size(23, 20)
+        Me.tsBtnPlay.Text = "ToolStripButton3"
+        Me.tsBtnPlay.Visible = False
         '
         'tsBtnPause
         '
@@ -392,7 +392,7 @@ Partial Class CadenzoDLL
     Friend WithEvents tscboMidiOutInstruments As System.Windows.Forms.ToolStripComboBox
     Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents tsBtnStop As System.Windows.Forms.ToolStripButton
-    Friend WithEvents tsptnPlay As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsBtnPlay As System.Windows.Forms.ToolStripButton
     Friend WithEvents tsBtnPause As System.Windows.Forms.ToolStripButton
     Friend WithEvents tsBtnRecord As System.Windows.Forms.ToolStripButton
     Friend WithEvents pnlTastenVorlagen As System.Windows.Forms.Panel

@@ -64,8 +64,7 @@ Public Class CadenzoDLL
 
         For i As Short = 0 To UBound(picTasten)
             picTasten(i) = New PictureBox()
-            Dim pic As PictureBox = picTasten(i)
-            With pic
+            With picTasten(i)
                 .Parent = pnlKlavier
                 .Parent.Controls.Add(picTasten(i))
                 ' Pattern per semitone from C: 1 white, 2 black.
@@ -99,7 +98,6 @@ Public Class CadenzoDLL
                 AddHandler .MouseEnter, AddressOf picTaste_MouseEnter
                 AddHandler .MouseLeave, AddressOf picTaste_MouseLeave
             End With
-            pic = Nothing
         Next i
 
         'für schnelleres Verschieben der Klaviertasten Schwarze Tasten nach vorne holen
@@ -691,8 +689,7 @@ Public Class CadenzoDLL
         If tsbtnMidiOutAktiv.Checked Then
             CMidi.midiOutClose()
         Else
-            Dim outdev As Short = tscboMidiOutDevs.SelectedIndex
-            CMidi.MIDIOutOpen(outdev)
+            CMidi.MIDIOutOpen(tscboMidiOutDevs.SelectedIndex)
         End If
         CheckMidiStatus()
     End Sub
@@ -741,7 +738,7 @@ Public Class CadenzoDLL
                 KlavierNeu()
             Case 1
                 '--- Abspielen ---
-                tsbtnStatus.Image = tsptnPlay.Image
+                tsbtnStatus.Image = tsBtnPlay.Image
                 CG.cMF.MusicPlay(0, 0)
                 ' The status image shows Stop once MusicPlay returns.
                 SetModus(0, False)
@@ -822,8 +819,7 @@ Public Class CadenzoDLL
     ''' Reopens the selected device every time the list closes, even if unchanged.
     ''' </summary>
     Private Sub tscboMidiOutDevs_DropDownClosed(ByVal sender As Object, ByVal e As System.EventArgs) Handles tscboMidiOutDevs.DropDownClosed
-        Dim out_dev As Short = tscboMidiOutDevs.SelectedIndex
-        CMidi.MIDIOutOpen(out_dev)
+        CMidi.MIDIOutOpen(tscboMidiOutDevs.SelectedIndex)
         CheckMidiStatus()
     End Sub
 
