@@ -111,15 +111,15 @@ Public Class MidiFile2
 
             Dim MidiData() As Byte
             For i As Integer = 0 To tMidi.Track(TrackNr).Count - 1
-                Dim ObjClone As MidiElementeType = tMidi.Track(TrackNr).Item(i)
+                Dim element As MidiElementeType = tMidi.Track(TrackNr).Item(i)
                 ' Events before StartTicks are not sent, but their deltas still advance
                 ' TicksVerstrichen, so the start point stays in time.
                 If tMidi.TicksVerstrichen >= StartTicks Then
-                    MidiData = ObjClone.Data.Clone
-                    WarteAufDeltaTime(ObjClone.DeltaTime)
+                    MidiData = element.Data.Clone
+                    WarteAufDeltaTime(element.DeltaTime)
                     If tMidi.IsPlaying = False Then Exit Sub
                     If tMidi.TicksMelder > 0 Then
-                        If tMidi.TicksVerstrichen + ObjClone.DeltaTime >= tMidi.TicksMelder Then
+                        If tMidi.TicksVerstrichen + element.DeltaTime >= tMidi.TicksMelder Then
                             ' Cleared after firing, so Ticks_Melder is raised once per value set.
                             tMidi.TicksMelder = 0
                             RaiseEvent Ticks_Melder()
@@ -127,8 +127,8 @@ Public Class MidiFile2
                     End If
 
                     If IsNothing(dic_Channel) = False Then
-                        If dic_Channel.ContainsKey(ObjClone.Kanal) Then
-                            Dim channeldetail = dic_Channel(ObjClone.Kanal)
+                        If dic_Channel.ContainsKey(element.Kanal) Then
+                            Dim channeldetail = dic_Channel(element.Kanal)
                             ' Muted channels skip output only; the wait has already happened, so
                             ' the timing of the other channels is kept.
                             If channeldetail.Aktiv = False Then GoTo NaechstesElement
@@ -141,17 +141,17 @@ Public Class MidiFile2
                             ' keeps its original notes; a note it moves out of 0 to 127 is left out.
                             If MidiData(1) + i_Transpose < 0 Or MidiData(1) + i_Transpose > 127 Then GoTo NaechstesElement
                             MidiData(1) += i_Transpose
-                            RaiseEvent Ton_Out(MidiData(1), 0, ObjClone.Kanal)
+                            RaiseEvent Ton_Out(MidiData(1), 0, element.Kanal)
                         Case 144 To 159
                             If MidiData(1) + i_Transpose < 0 Or MidiData(1) + i_Transpose > 127 Then GoTo NaechstesElement
                             MidiData(1) += i_Transpose
-                            RaiseEvent Ton_Out(MidiData(1), MidiData(2), ObjClone.Kanal)
+                            RaiseEvent Ton_Out(MidiData(1), MidiData(2), element.Kanal)
                     End Select
 
-                    RaiseEvent Midi_Out(MidiData, ObjClone.Kanal)
+                    RaiseEvent Midi_Out(MidiData, element.Kanal)
                 End If
 NaechstesElement:
-                tMidi.TicksVerstrichen += ObjClone.DeltaTime
+                tMidi.TicksVerstrichen += element.DeltaTime
             Next
         Catch ex As Exception
         Finally
@@ -190,17 +190,17 @@ NaechstesElement:
                 Throw New Exception("Track is out of index")
             End If
 
-            For jCount As Integer = 0 To tMidi.Track(TrackNr).Count - 1
-                Dim ObjClone As MidiElementeType = tMidi.Track(TrackNr).Item(jCount)
-                HatNote = (ObjClone.Data(0) >= 128 And ObjClone.Data(0) <= 143) Or (ObjClone.Data(0) >= 144 AndAlso ObjClone.Data(0) <= 159 AndAlso ObjClone.Data(2) = 0)
+            For i As Integer = 0 To tMidi.Track(TrackNr).Count - 1
+                Dim element As MidiElementeType = tMidi.Track(TrackNr).Item(i)
+                HatNote = (element.Data(0) >= 128 And element.Data(0) <= 143) Or (element.Data(0) >= 144 AndAlso element.Data(0) <= 159 AndAlso element.Data(2) = 0)
                 If HatNote Then
                     ' Each note end gets the fixed delta and every other event gets delta 0, a
                     ' note-on also velocity 100, so all notes last the given ticks and sound at
                     ' velocity 100.
-                    tMidi.Track(TrackNr).Item(jCount) = New MidiElementeType(ticks, ObjClone.Data)
+                    tMidi.Track(TrackNr).Item(i) = New MidiElementeType(ticks, element.Data)
                 Else
-                    If ObjClone.Data(0) >= 144 And ObjClone.Data(0) <= 159 Then ObjClone.Data(2) = 100
-                    tMidi.Track(TrackNr).Item(jCount) = New MidiElementeType(0, ObjClone.Data)
+                    If element.Data(0) >= 144 And element.Data(0) <= 159 Then element.Data(2) = 100
+                    tMidi.Track(TrackNr).Item(i) = New MidiElementeType(0, element.Data)
                 End If
             Next
         Catch ex As Exception
@@ -273,15 +273,15 @@ NaechstesElement:
             End If
 
             For i As Integer = 0 To tMidi.Track(TrackNr).Count - 1
-                Dim ObjClone As MidiElementeType = tMidi.Track(TrackNr).Item(i)
-                If ObjClone.Kanal > -1 Then
-                    AddToDic(ObjClone.Kanal)
-                    Select Case ObjClone.Data(0)
+                Dim element As MidiElementeType = tMidi.Track(TrackNr).Item(i)
+                If element.Kanal > -1 Then
+                    AddToDic(element.Kanal)
+                    Select Case element.Data(0)
                         Case 192 To 207
-                            AddToDic(ObjClone.Kanal, ObjClone.Data(1))
+                            AddToDic(element.Kanal, element.Data(1))
                         Case 144 To 159
                             ' A note-on with velocity 0 ends a note and is not counted.
-                            If ObjClone.Data(2) > 0 Then AddToDic(ObjClone.Kanal, , True)
+                            If element.Data(2) > 0 Then AddToDic(element.Kanal, , True)
                     End Select
                 End If
             Next
@@ -291,7 +291,7 @@ NaechstesElement:
     End Sub
 
     Public Function GetAllChannels(Optional ByVal TrackNr As Short = 0) As Short()
-        Dim anzkanäle() As Short
+        Dim kanäle() As Short
         Dim arrCount As Short
         SetChannelDetails(TrackNr)
         If dic_Channel Is Nothing Then
@@ -299,20 +299,20 @@ NaechstesElement:
         Else
             If dic_Channel.Count = 0 Then Return Nothing
         End If
-        ReDim anzkanäle(dic_Channel.Count - 1)
+        ReDim kanäle(dic_Channel.Count - 1)
 
         arrCount = 0
         For Each kp As Short In dic_Channel.Keys
-            anzkanäle(arrCount) = kp
+            kanäle(arrCount) = kp
             arrCount += 1
         Next
-        Return anzkanäle
+        Return kanäle
     End Function
 
     Public Sub LoadMidiText(ByVal sMTF As String)
         Try
             If sMTF.StartsWith("MTF1") Then
-                Dim iStartTicks As Integer
+                Dim iDelta As Integer
                 Dim iTicks As Integer
                 Dim midiDaten() As Byte
                 Dim anzZeichen As Integer
@@ -337,17 +337,17 @@ NaechstesElement:
                 ReDim midiDaten(2)
                 anzZeichen = Len(sMTF)
                 Do
-                    iStartTicks = InStr(MTFENC, Mid(sMTF, showPos, 1)) - 1
-                    If iStartTicks < 0 Then Throw New Exception("Zeichen " & Mid(sMTF, showPos, 1) & " an Position " & showPos.ToString & " ist kein gültige Deltatime.")
-                    If iStartTicks > 35 Then
+                    iDelta = InStr(MTFENC, Mid(sMTF, showPos, 1)) - 1
+                    If iDelta < 0 Then Throw New Exception("Zeichen " & Mid(sMTF, showPos, 1) & " an Position " & showPos.ToString & " ist kein gültige Deltatime.")
+                    If iDelta > 35 Then
                         showPos += 1
                         j = InStr(MTFENC, Mid(sMTF, showPos, 1)) - 1
                         If j < 0 Then Throw New Exception("Zeichen " & Mid(sMTF, showPos, 1) & " an Position " & showPos.ToString & " ist kein gültige zweistellige Deltatime.")
                         ' A value above 35 starts a two-character delta, (first - 36) * 62 +
                         ' second, so "a2" gives (37 - 36) * 62 + 2 = 64.
-                        iStartTicks = (iStartTicks - 36) * 62 + j
+                        iDelta = (iDelta - 36) * 62 + j
                     End If
-                    iTicks += iStartTicks
+                    iTicks += iDelta
                     showPos += 1
                     k = InStr(MTFENC, Mid(sMTF, showPos, 1)) - 1
                     If k < 0 Then Throw New Exception("Zeichen " & Mid(sMTF, showPos, 1) & " an Position " & showPos.ToString & " steht für keine Note.")
@@ -355,7 +355,7 @@ NaechstesElement:
                     If l < 0 Then Throw New Exception("Zeichen " & Mid(sMTF, showPos + 1, 1) & " an Position " & showPos.ToString & " steht für keine Anschlagstärke.")
                     Select Case k
                         Case 1
-                            midiDaten = GetMidiDataControlCange(l - 36)
+                            midiDaten = GetMidiDataControlChange(l - 36)
                         Case 4
                             midiDaten = GetMidiDataPitchBend(l - 26)
                         ' Indexes 10 to 62 are notes at offset index - 36 from the base, i.e. -26
@@ -373,8 +373,7 @@ NaechstesElement:
                         Case Else
                             Throw New Exception("Zeichen " & Mid(MTFENC, k + 1, 1) & " an Position " & showPos.ToString & " ist weder Note noch Controller.")
                     End Select
-                    Dim msgtext() As Byte = midiDaten.Clone
-                    tMidi.Track(0).Add(New MidiElementeType(iStartTicks, msgtext))
+                    tMidi.Track(0).Add(New MidiElementeType(iDelta, midiDaten.Clone))
                     showPos += 2
                 Loop Until showPos >= anzZeichen - 1
                 tMidi.TicksGesamt = iTicks
@@ -385,7 +384,7 @@ NaechstesElement:
     End Sub
     Public Function GetMidiText(Optional ByVal iTrack As Short = 0) As String
         Dim eNote As MidiElementeType
-        Dim jCount0 As Integer
+        Dim i As Integer
         Dim delta As Integer = 0
         Dim miniPPQN As Short 'wandellt die Ticks per Qarter Note
         Dim stbr As New StringBuilder
@@ -397,8 +396,8 @@ NaechstesElement:
             miniPPQN = miniPPQN * 2
         End While
 
-        For jCount0 = 0 To tMidi.Track(iTrack).Count - 1
-            eNote = tMidi.Track(iTrack).Item(jCount0)
+        For i = 0 To tMidi.Track(iTrack).Count - 1
+            eNote = tMidi.Track(iTrack).Item(i)
             delta += eNote.DeltaTime
             If UBound(eNote.Data) = 2 Then
                 ' Only the events written below (note off/on, control change) write a delta; the deltas
@@ -482,7 +481,7 @@ NaechstesElement:
         End Select
         If id > 0 Then
             ' Mid is one-based, so id selects index id - 1; sustain on (id 39) becomes index 38,
-            ' which GetMidiDataControlCange reads back as 38 - 36 = 2, controller 64 value 127.
+            ' which GetMidiDataControlChange reads back as 38 - 36 = 2, controller 64 value 127.
             Return "1" & Mid(MTFENC, id, 1)
         Else
             ' Unlisted controllers are written as "-" (index 64), which reads back as controller 0
@@ -492,13 +491,13 @@ NaechstesElement:
 
     End Function
     Private Function GetPitchBend(ByVal lsb As Short) As String
-        Dim iz As Object = lsb - 27
+        Dim iz As Short = lsb - 27
         If iz < 10 Then iz = 10
         If iz > 62 Then iz = 62
         Return "4" & Mid(MTFENC, iz, 1)
     End Function
 
-    Private Function GetMidiDataControlCange(ByVal iNr As Short) As Byte()
+    Private Function GetMidiDataControlChange(ByVal iNr As Short) As Byte()
         Dim daten() As Byte
         ReDim daten(2)
         daten(0) = 176
