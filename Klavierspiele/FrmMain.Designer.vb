@@ -45,14 +45,14 @@ Partial Class FrmMain
         Me.Label1 = New System.Windows.Forms.Label
         Me.TabPage2 = New System.Windows.Forms.TabPage
         Me.Label9 = New System.Windows.Forms.Label
-        Me.lblHight1 = New System.Windows.Forms.Label
+        Me.lblHigh1 = New System.Windows.Forms.Label
         Me.Label12 = New System.Windows.Forms.Label
         Me.lblScore1 = New System.Windows.Forms.Label
         Me.txtSpiel1 = New System.Windows.Forms.TextBox
         Me.TabPage3 = New System.Windows.Forms.TabPage
         Me.Label8 = New System.Windows.Forms.Label
         Me.chkWdh2 = New System.Windows.Forms.CheckBox
-        Me.lblHight2 = New System.Windows.Forms.Label
+        Me.lblHigh2 = New System.Windows.Forms.Label
         Me.Label10 = New System.Windows.Forms.Label
         Me.lblScore2 = New System.Windows.Forms.Label
         Me.txtSpiel2 = New System.Windows.Forms.TextBox
@@ -332,7 +332,7 @@ Partial Class FrmMain
         'TabPage2
         '
         Me.TabPage2.Controls.Add(Me.Label9)
-        Me.TabPage2.Controls.Add(Me.lblHight1)
+        Me.TabPage2.Controls.Add(Me.lblHigh1)
         Me.TabPage2.Controls.Add(Me.Label12)
         Me.TabPage2.Controls.Add(Me.lblScore1)
         Me.TabPage2.Controls.Add(Me.txtSpiel1)
@@ -353,18 +353,18 @@ Partial Class FrmMain
         Me.Label9.TabIndex = 17
         Me.Label9.Text = "Highscore:"
         '
-        'lblHight1
+        'lblHigh1
         '
-        Me.lblHight1.AutoSize = True
-        Me.lblHight1.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(192, Byte), Integer))
-        Me.lblHight1.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
-        Me.lblHight1.Font = New System.Drawing.Font("Microsoft Sans Serif", 20.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.lblHight1.ForeColor = System.Drawing.Color.FromArgb(CType(CType(64, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer))
-        Me.lblHight1.Location = New System.Drawing.Point(393, 45)
-        Me.lblHight1.Name = "lblHight1"
-        Me.lblHight1.Size = New System.Drawing.Size(61, 33)
-        Me.lblHight1.TabIndex = 16
-        Me.lblHight1.Text = "000"
+        Me.lblHigh1.AutoSize = True
+        Me.lblHigh1.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(192, Byte), Integer))
+        Me.lblHigh1.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.lblHigh1.Font = New System.Drawing.Font("Microsoft Sans Serif", 20.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblHigh1.ForeColor = System.Drawing.Color.FromArgb(CType(CType(64, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer))
+        Me.lblHigh1.Location = New System.Drawing.Point(393, 45)
+        Me.lblHigh1.Name = "lblHigh1"
+        Me.lblHigh1.Size = New System.Drawing.Size(61, 33)
+        Me.lblHigh1.TabIndex = 16
+        Me.lblHigh1.Text = "000"
         '
         'Label12
         '
@@ -404,7 +404,7 @@ Partial Class FrmMain
         '
         Me.TabPage3.Controls.Add(Me.Label8)
         Me.TabPage3.Controls.Add(Me.chkWdh2)
-        Me.TabPage3.Controls.Add(Me.lblHight2)
+        Me.TabPage3.Controls.Add(Me.lblHigh2)
         Me.TabPage3.Controls.Add(Me.Label10)
         Me.TabPage3.Controls.Add(Me.lblScore2)
         Me.TabPage3.Controls.Add(Me.txtSpiel2)
@@ -437,18 +437,18 @@ Partial Class FrmMain
         Me.ToolTip1.SetToolTip(Me.chkWdh2, "Immer wieder automatisch neu starten")
         Me.chkWdh2.UseVisualStyleBackColor = True
         '
-        'lblHight2
+        'lblHigh2
         '
-        Me.lblHight2.AutoSize = True
-        Me.lblHight2.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(192, Byte), Integer))
-        Me.lblHight2.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
-        Me.lblHight2.Font = New System.Drawing.Font("Microsoft Sans Serif", 20.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.lblHight2.ForeColor = System.Drawing.Color.FromArgb(CType(CType(64, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer))
-        Me.lblHight2.Location = New System.Drawing.Point(118, 38)
-        Me.lblHight2.Name = "lblHight2"
-        Me.lblHight2.Size = New System.Drawing.Size(61, 33)
-        Me.lblHight2.TabIndex = 12
-        Me.lblHight2.Text = "000"
+        Me.lblHigh2.AutoSize = True
+        Me.lblHigh2.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(192, Byte), Integer))
+        Me.lblHigh2.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.lblHigh2.Font = New System.Drawing.Font("Microsoft Sans Serif", 20.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblHigh2.ForeColor = System.Drawing.Color.FromArgb(CType(CType(64, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer))
+        Me.lblHigh2.Location = New System.Drawing.Point(118, 38)
+        Me.lblHigh2.Name = "lblHigh2"
+        Me.lblHigh2.Size = New System.Drawing.Size(61, 33)
+        Me.lblHigh2.TabIndex = 12
+        Me.lblHigh2.Text = "000"
         '
         'Label10
         '
@@ -779,13 +779,13 @@ Partial Class FrmMain
     Friend WithEvents txtSpiel3 As System.Windows.Forms.TextBox
     Friend WithEvents txtSpiel2 As System.Windows.Forms.TextBox
     Friend WithEvents Label8 As System.Windows.Forms.Label
-    Friend WithEvents lblHight2 As System.Windows.Forms.Label
+    Friend WithEvents lblHigh2 As System.Windows.Forms.Label
     Friend WithEvents Label10 As System.Windows.Forms.Label
     Friend WithEvents lblScore2 As System.Windows.Forms.Label
     Friend WithEvents btnVorgeben As System.Windows.Forms.Button
     Friend WithEvents txtSpiel1 As System.Windows.Forms.TextBox
     Friend WithEvents Label9 As System.Windows.Forms.Label
-    Friend WithEvents lblHight1 As System.Windows.Forms.Label
+    Friend WithEvents lblHigh1 As System.Windows.Forms.Label
     Friend WithEvents Label12 As System.Windows.Forms.Label
     Friend WithEvents lblScore1 As System.Windows.Forms.Label
     Friend WithEvents txtInfo As System.Windows.Forms.TextBox

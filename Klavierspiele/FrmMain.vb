@@ -39,9 +39,9 @@ Public Class FrmMain
         CG.ProgName = "Klavierspiele,KLTR,7,68"
         CG.ProgDescription = "Dies ist ein Bonus des Cadenzo-Klaviertrainers. Die Software läuft als Vollversion wenn der Klaviertrainer bzw. Cadenzo-Komplett freigeschaltet worden ist."
 
-        cboTonAnz.Text = CStr(3)
+        cboTonAnz.Text = "3"
         cboTonPlus.SelectedIndex = 2
-        cboTonUmfang.Text = CStr(5)
+        cboTonUmfang.Text = "5"
 
         cboRhythmus.SelectedIndex = 0
         cboSpeed.SelectedIndex = 2
@@ -108,7 +108,7 @@ Public Class FrmMain
                 Exit Sub
             End If
             i_TonCounter += 1
-            lblInfo.Text = "richtig: " & CStr(i_TonCounter) & " Töne"
+            lblInfo.Text = "richtig: " & i_TonCounter & " Töne"
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical)
@@ -122,8 +122,8 @@ Public Class FrmMain
                 lblScore1.Text = i_TonCounter.ToString("000")
                 ' Val reads the "000" label text as 0, so any score above zero sets a new high
                 ' score.
-                If i_TonCounter > Val(lblHight1.Text) Then
-                    lblHight1.Text = i_TonCounter.ToString("000")
+                If i_TonCounter > Val(lblHigh1.Text) Then
+                    lblHigh1.Text = i_TonCounter.ToString("000")
                 End If
 
                 RichtigLabel()
@@ -184,42 +184,42 @@ Public Class FrmMain
         'zufällige tonfolge erzeugen
         Dim r As New Random
         Dim bg_schwarztasten As Boolean
-        Dim i_ctone As Short
-        Dim i_plus As Short
+        Dim i_tonumfang As Short
+        Dim i_ersterton As Short
         Dim i_startton As Short
-        Dim i_anschlaghoehe As Short
-        Dim i_velocity As Short
+        Dim i_grundlaenge As Short
+        Dim i_rhythmus As Short
         Dim i_notenart As Short
         Dim i_ton As Byte = 0
         If tonanz = 0 Then
             ' Val("+2") is 2, and Next(0, 2) adds 0 or 1. With minimum 3 and "+2" the melody has 3
             ' or 4 tones.
-            tonanz = CShort(Val(cboTonAnz.Text) + r.Next(0, CInt(Val(cboTonPlus.Text))))
+            tonanz = Val(cboTonAnz.Text) + r.Next(0, Val(cboTonPlus.Text))
         End If
         bg_schwarztasten = chkSchwarzeTasten.Checked 'ton darf eine schwarze taste sein
         i_startton = 60
         ' The speed index 0 to 4 gives base lengths 256, 384, 512, 640 and 768. The tone length is
         ' i_notenart times this, so "normal" with a whole note gives 4 * 512 = 2048.
-        i_anschlaghoehe = CShort(256 + 128 * cboSpeed.SelectedIndex)
+        i_grundlaenge = 256 + 128 * cboSpeed.SelectedIndex
 
-        i_ctone = CShort(Val(cboTonUmfang.Text))
-        i_velocity = CShort(cboRhythmus.SelectedIndex)
+        i_tonumfang = Val(cboTonUmfang.Text)
+        i_rhythmus = cboRhythmus.SelectedIndex
 
-        i_plus = 0
+        i_ersterton = 0
         ' Counts the tones the range allows; with fewer than three, a later tone cannot differ from
         ' both the first tone and its predecessor.
         Dim i_erlaubt As Short = 0
-        For t As Integer = i_startton To i_startton + i_ctone
+        For t As Integer = i_startton To i_startton + i_tonumfang
             If bg_schwarztasten Or Choose(t Mod 12 + 1, 1, 2, 1, 2, 1, 1, 2, 1, 2, 1, 2, 1) = 1 Then i_erlaubt += 1S
         Next t
         For i As Integer = 1 To tonanz
-            Dim i_tonovor As Short = i_ton
+            Dim i_tonvorher As Short = i_ton
             Dim bg_ok As Boolean
 
             Do 'bis ein passender zufallsklang gefunden worden ist
                 ' Random.Next excludes its upper bound, so tones run from 60 to 60 + range
                 ' inclusive. A range of 5 gives 60 to 65.
-                i_ton = CByte(r.Next(i_startton, i_startton + i_ctone + 1)) 'hellstes falsches c ausschließen
+                i_ton = r.Next(i_startton, i_startton + i_tonumfang + 1) 'hellstes falsches c ausschließen
                 bg_ok = True
 
                 ' Choose maps the pitch class to 1 for a white key and 2 for a black key, with
@@ -228,28 +228,28 @@ Public Class FrmMain
                 If bg_schwarztasten = False And Choose(i_ton Mod 12 + 1, 1, 2, 1, 2, 1, 1, 2, 1, 2, 1, 2, 1) = 2 Then 'darf keine schwarze taste sein und ist eine
                     bg_ok = False
                 End If
-                ' i_plus stays 0 unless ohnetonwiederholung is set, and then it holds the first
+                ' i_ersterton stays 0 unless ohnetonwiederholung is set, and then it holds the first
                 ' tone. Tones start at 60, so this check never fires for the first tone. Later
                 ' tones may neither equal the first tone, where the range allows three tones or
                 ' more, nor repeat their predecessor.
-                If ohnetonwiederholung And i_erlaubt > 2 And i_ton = i_plus Then 'darf nicht identisch wie schon mal gespielt
+                If ohnetonwiederholung And i_erlaubt > 2 And i_ton = i_ersterton Then 'darf nicht identisch wie schon mal gespielt
                     bg_ok = False
                 End If
 
-                If ohnetonwiederholung And i_ton = i_tonovor Then
+                If ohnetonwiederholung And i_ton = i_tonvorher Then
                     'darf nicht identisch zum vorhergehenden sein
                     bg_ok = False
                 End If
             Loop Until bg_ok = True
 
-            If ohnetonwiederholung And i = 1 Then i_plus = i_ton
+            If ohnetonwiederholung And i = 1 Then i_ersterton = i_ton
 
             ' Note values are drawn from 1 to 3. Rhythm 0 forces 4 for every note. Rhythm 1 shifts
             ' 1 to 2 and 3 to 4, leaving only 2 and 4. Rhythm 2 keeps 1 to 3.
-            i_notenart = CShort(r.Next(1, 3 + 1))
-            If i_velocity = 0 Then i_notenart = 4 'nur ganze zulassen
+            i_notenart = r.Next(1, 3 + 1)
+            If i_rhythmus = 0 Then i_notenart = 4 'nur ganze zulassen
 
-            If i_velocity = 1 And (i_notenart = 1 Or i_notenart = 3) Then
+            If i_rhythmus = 1 And (i_notenart = 1 Or i_notenart = 3) Then
                 'nur eigrad und halbe auswählen
                 i_notenart += 1
             End If
@@ -257,7 +257,7 @@ Public Class FrmMain
             ' Each tone is added twice: first with 100 and length 0, then with 0 and the computed
             ' length.
             CG.cMF.AddNote(i_ton, 100, 0)            'keinton, kein klang
-            CG.cMF.AddNote(i_ton, 0, CInt(i_notenart * i_anschlaghoehe)) 'ton
+            CG.cMF.AddNote(i_ton, 0, i_notenart * i_grundlaenge) 'ton
         Next i
         If neu Then
             CaDLL1.SetModus(0, False)
@@ -269,26 +269,24 @@ Public Class FrmMain
         'zufällige tonfolge erzeugen
         Dim r As New Random
         Dim bg_schwarztasten As Boolean
-        Dim i_ctone As Short
+        Dim i_tonumfang As Short
         Dim i_startton As Short
-        Dim i_anschlaghoehe As Short
-        Dim i_velocity As Short
+        Dim i_grundlaenge As Short
 
         Dim i_ton As Byte = 0
 
         bg_schwarztasten = chkSchwarzeTasten.Checked 'ton darf eine schwarze taste sein
         i_startton = 60
-        i_anschlaghoehe = 1024
+        i_grundlaenge = 1024
 
-        i_ctone = CShort(Val(cboTonUmfang.Text))
-        i_velocity = 4
+        i_tonumfang = Val(cboTonUmfang.Text)
 
         Do 'bis ein passender zufallsklang gefunden worden ist
-            i_ton = CByte(r.Next(i_startton, i_startton + i_ctone + 1)) 'hellstes falsches c ausschließen
+            i_ton = r.Next(i_startton, i_startton + i_tonumfang + 1) 'hellstes falsches c ausschließen
         Loop While bg_schwarztasten = False And Choose(i_ton Mod 12 + 1, 1, 2, 1, 2, 1, 1, 2, 1, 2, 1, 2, 1) = 2  'kein schwarzer ton
 
         CG.cMF.AddNote(i_ton, 100, 0)
-        CG.cMF.AddNote(i_ton, 0, i_anschlaghoehe)
+        CG.cMF.AddNote(i_ton, 0, i_grundlaenge)
 
     End Sub
 
@@ -299,7 +297,7 @@ Public Class FrmMain
 
 
     Private Sub TabControl1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TabControl1.SelectedIndexChanged
-        Dim i_sp As Short = CShort(TabControl1.SelectedIndex)
+        Dim i_sp As Short = TabControl1.SelectedIndex
 
         ' Only the game tabs 1 to 3 enable Start. Tab 0 holds the settings.
         btnStartStop.Enabled = i_sp >= 1 And i_sp <= 3
@@ -313,7 +311,6 @@ Public Class FrmMain
             MsgBox("Bitte erst das aktuelle Spiel beenden", MsgBoxStyle.Information)
             Exit Sub
         End If
-        Dim i_sp As Short = CShort(TabControl1.SelectedIndex)
 
     End Sub
 
@@ -322,12 +319,10 @@ Public Class FrmMain
         'ermittelt welche töne nachgespielt worden sind
 
 
-        Dim i_maxDelta As Integer = 9999
-        ' Despite the names, i_minDelta collects the largest delta and i_maxDelta the smallest.
-        ' The same holds for the two velocity fields.
-        Dim i_minDelta As Integer = 0
-        Dim i_maxVeloDif As Short = 9999
-        Dim i_minVeloDif As Short = 0
+        Dim i_minDelta As Integer = 9999
+        Dim i_maxDelta As Integer = 0
+        Dim i_minVeloDif As Short = 9999
+        Dim i_maxVeloDif As Short = 0
 
         Dim i_anz As Integer = 0
         Try
@@ -340,19 +335,19 @@ Public Class FrmMain
                     ' still counts every valid note.
                     If i_anz > 1 Then
                         'erster ton ist nur einsatz und taugt nicht zum messen
-                        If nachtyp.delta > i_minDelta Then i_minDelta = nachtyp.delta
-                        If nachtyp.delta < i_maxDelta Then i_maxDelta = nachtyp.delta
-                        If nachtyp.velodif > i_minVeloDif Then i_minVeloDif = nachtyp.velodif
-                        If nachtyp.velodif < i_maxVeloDif Then i_maxVeloDif = nachtyp.velodif
+                        If nachtyp.delta > i_maxDelta Then i_maxDelta = nachtyp.delta
+                        If nachtyp.delta < i_minDelta Then i_minDelta = nachtyp.delta
+                        If nachtyp.velodif > i_maxVeloDif Then i_maxVeloDif = nachtyp.velodif
+                        If nachtyp.velodif < i_minVeloDif Then i_minVeloDif = nachtyp.velodif
                     End If
                 End If
             Next nachtyp
             ' deltaproz is smallest over largest delta in per mille, and 1000 means perfectly
             ' even. For example, deltas 120 and 80 give 667 and a deltadif of 40. Without a largest
             ' delta above 0 it stays as it is.
-            If i_minDelta > 0 Then deltaproz = CInt(1000 * (i_maxDelta / i_minDelta))
-            deltadif = i_minDelta - i_maxDelta
-            velodif = CShort(i_minVeloDif - i_maxVeloDif)
+            If i_maxDelta > 0 Then deltaproz = 1000 * (i_minDelta / i_maxDelta)
+            deltadif = i_maxDelta - i_minDelta
+            velodif = i_maxVeloDif - i_minVeloDif
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
@@ -386,7 +381,6 @@ Public Class FrmMain
             Dim i_sehrgenau As Short
             Dim i_genau As Short
             Dim i_falsch As Short
-            Dim i_weit As Short
             Dim i_fruh As Short
             Dim i_spat As Short
             Dim i_score As Short
@@ -397,39 +391,39 @@ Public Class FrmMain
                     ' exactly 300 as exact. Deltas beyond plus or minus 1000, other than 999999,
                     ' are not counted at all.
                     Case -100 To 100
-                        i_sehrgenau += CShort(1)
+                        i_sehrgenau += 1S
 
                     Case -300 To -100, 100 To 300
-                        i_genau += CShort(1)
+                        i_genau += 1S
 
                     Case -1000 To -300
-                        i_fruh += CShort(1)
+                        i_fruh += 1S
 
                     Case 300 To 1000
-                        i_spat += CShort(1)
+                        i_spat += 1S
 
                     Case 999999, -999999
-                        i_falsch += CShort(1)
+                        i_falsch += 1S
                 End Select
             Next nachtyp
 
             ' For example, 3 very exact, 2 exact and 1 early give 30 + 10 + 1 = 41 points.
             ' Mistakes add nothing.
-            i_score = CShort(i_sehrgenau * 10S + i_genau * 5S + i_fruh * CShort(1) + i_spat * CShort(1))
+            i_score = i_sehrgenau * 10S + i_genau * 5S + i_fruh + i_spat
             Dim sb As New Text.StringBuilder
             sb.AppendLine(CStr(Now))
-            sb.AppendLine("Sehr genau: " & CStr(i_sehrgenau) & " x 10 Punkte")
-            sb.AppendLine("Ziemlich genau: " & CStr(i_genau) & " x 5 Punkte")
-            sb.AppendLine("Zu früh: " & CStr(i_fruh) & " x 1 Punkt")
-            sb.AppendLine("Zu spät: " & CStr(i_spat) & " x 1 Punkt")
-            sb.AppendLine("Falsch: " & CStr(i_falsch))
-            sb.AppendLine("Punkte: " & CStr(i_score))
+            sb.AppendLine("Sehr genau: " & i_sehrgenau & " x 10 Punkte")
+            sb.AppendLine("Ziemlich genau: " & i_genau & " x 5 Punkte")
+            sb.AppendLine("Zu früh: " & i_fruh & " x 1 Punkt")
+            sb.AppendLine("Zu spät: " & i_spat & " x 1 Punkt")
+            sb.AppendLine("Falsch: " & i_falsch)
+            sb.AppendLine("Punkte: " & i_score)
             sb.AppendLine("-----")
             txtSpiel2.Text = sb.ToString & txtSpiel2.Text
 
             lblScore2.Text = i_score.ToString("000")
-            If i_score > Val(lblHight2.Text) Then
-                lblHight2.Text = i_score.ToString("000")
+            If i_score > Val(lblHigh2.Text) Then
+                lblHigh2.Text = i_score.ToString("000")
             End If
 
         Catch ex As Exception
@@ -447,7 +441,7 @@ Public Class FrmMain
         i_anzahl = GetStatistik(deltaproz, deltadif, velodif)
 
         ' The remaining countdown, which started at 600, is taken as the speed points.
-        Dim i_scoreold As Short = CShort(Val(lblScore3.Text)) 'geschwindigkeitspunkte
+        Dim i_scoreold As Short = Val(lblScore3.Text) 'geschwindigkeitspunkte
         Dim i_scorenoten As Integer = i_anzahl * 5 'punkte für gespielte noten
         Dim i_zusatz_zeit As Short = 0
         ' The tempo bonus needs either an evenness above 750 per mille or a spread of less than
@@ -463,12 +457,12 @@ Public Class FrmMain
         End If
 
         Dim sb As New Text.StringBuilder
-        sb.AppendLine(CStr(Now) & " Geschwindigkeitspunkte: " & i_scoreold.ToString("000"))
-        sb.AppendLine("Zusatzpunkte für gespielte Noten: " & CStr(i_anzahl) & " x 5 = " & CStr(i_scorenoten))
-        sb.AppendLine("Zusatzpunkte für gleichmäßiges Tempo: " & CStr(i_zusatz_zeit))
-        sb.AppendLine("Zusatzpunkte für gleichmäßigen Anschlag: " & CStr(i_zusatz_lautst))
+        sb.AppendLine(Now & " Geschwindigkeitspunkte: " & i_scoreold.ToString("000"))
+        sb.AppendLine("Zusatzpunkte für gespielte Noten: " & i_anzahl & " x 5 = " & i_scorenoten)
+        sb.AppendLine("Zusatzpunkte für gleichmäßiges Tempo: " & i_zusatz_zeit)
+        sb.AppendLine("Zusatzpunkte für gleichmäßigen Anschlag: " & i_zusatz_lautst)
 
-        sb.AppendLine("Ergibt eine Gesamtpunktzahl von: " & CStr(i_scorenew))
+        sb.AppendLine("Ergibt eine Gesamtpunktzahl von: " & i_scorenew)
         sb.AppendLine("-----")
         txtSpiel3.Text = sb.ToString() & txtSpiel3.Text
     End Sub
@@ -478,12 +472,12 @@ Public Class FrmMain
 
         ' The channel stays at -1 while the new tone is played and is set to 0 only afterwards.
         ' SpielStop puts it back to -1.
-        CaDLL1.NachspielKanal = CShort(-1) 'Nix
+        CaDLL1.NachspielKanal = -1 'Nix
         lblInfo.Text = "Spiele vor..."
         CG.cMF.MusicPlay(0, 0)
         CG.cMF.MusicStop()
         lblInfo.Text = "Bitte nachspielen!"
-        CaDLL1.NachspielKanal = CShort(0)
+        CaDLL1.NachspielKanal = 0
     End Sub
 
     Private Sub Spiel2_Los(ByVal neu As Boolean, Optional ByVal zweimal As Boolean = True)
@@ -500,12 +494,12 @@ Public Class FrmMain
         If i_AktSpiel = 2 And zweimal = True Then CaDLL1.SetModus(1, False) 'nochmal
 
         CG.cMF.GetTicks2(True)
-        CaDLL1.NachspielKanal = CShort(0)
+        CaDLL1.NachspielKanal = 0
 
         If i_AktSpiel = 2 Then CaDLL1.SetModus(1, False)
 
 
-        CaDLL1.NachspielKanal = CShort(-1) 'Nix
+        CaDLL1.NachspielKanal = -1 'Nix
         If i_AktSpiel = 2 Then CaDLL1.SetModus(1, False)
 
         SpielStop()
@@ -530,9 +524,7 @@ Public Class FrmMain
 
     Private Sub Spiel3_Los()
 
-        Dim hasmusic As Boolean = CG.cMF.HasMusic(0)
-
-        If Not hasmusic Then
+        If Not CG.cMF.HasMusic(0) Then
             i_AktSpiel = 0
             MsgBox("Bitte erst das nachzuspielende Musikstück laden", MsgBoxStyle.Information, "Keine Musik im Speicher")
             Exit Sub
@@ -543,13 +535,13 @@ Public Class FrmMain
         ' runs.
         lblScore3.Text = "600"
         tmrCountDown.Enabled = True
-        CaDLL1.NachspielKanal = CShort(0)
+        CaDLL1.NachspielKanal = 0
 
     End Sub
 
     Private Sub SpielStart()
         Randomize()
-        Dim i_spiel As Short = CShort(TabControl1.SelectedIndex)
+        Dim i_spiel As Short = TabControl1.SelectedIndex
 
         ' The game number is the tab index, so tabs 1 to 3 must stay in game order.
         i_AktSpiel = i_spiel
@@ -577,9 +569,7 @@ Public Class FrmMain
 
     Private Sub SpielStop()
 
-        Dim i_altspiel As Short = i_AktSpiel
-
-        CaDLL1.NachspielKanal = CShort(-1) 'Nix
+        CaDLL1.NachspielKanal = -1 'Nix
 
         i_AktSpiel = 0
         i_TonCounter = 0
@@ -669,11 +659,7 @@ Public Class FrmMain
     End Sub
 
     Private Sub DateiSpeichern()
-        Dim mf As MidiFile = CG.cMF
-
-        Dim hasmusic As Boolean = CG.cMF.HasMusic(0)
-
-        If Not hasmusic Then
+        If Not CG.cMF.HasMusic(0) Then
             MsgBox("Es ist keine Musik im Speicher", MsgBoxStyle.Information, "Kein Speichern von Midi möglich")
             Return
         End If
@@ -688,7 +674,7 @@ Public Class FrmMain
             .Filter = "Midi-Datei (*.Mid)|*.Mid"
             If .ShowDialog = Windows.Forms.DialogResult.OK Then
 
-                If mf.HasCopyright Then
+                If CG.cMF.HasCopyright Then
                     If MsgBox("Achtung: Die originale Midi-Datei hatte Copyrights." & vbNewLine & "Sie dürfen die neue Datei ohne diese Informationen nicht verteilen, wenn das Original nicht " _
                     & "Ihr eigenes ist." & vbNewLine & vbNewLine _
                     & "Trotzdem speichern?", MsgBoxStyle.YesNo Or MsgBoxStyle.Information, "Original-Datei mit Copyright-Informationen") = MsgBoxResult.No Then
@@ -718,7 +704,7 @@ Public Class FrmMain
 
         If i_AktSpiel = 3 Then
             'score herunter zählen
-            Dim i_score As Integer = CInt(Val(lblScore3.Text) - 1)
+            Dim i_score As Integer = Val(lblScore3.Text) - 1
 
             ' The score stops at 000 and never goes negative.
             If i_score >= 0 Then
@@ -731,9 +717,7 @@ Public Class FrmMain
     End Sub
 
     Private Sub btnQuantisieren_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnQuantisieren.Click
-        Dim hasmusic As Boolean = CG.cMF.HasMusic(0)
-
-        If Not hasmusic Then
+        If Not CG.cMF.HasMusic(0) Then
             MsgBox("Es ist keine Musik im Speicher", MsgBoxStyle.Information, "Kein Speichern von Midi möglich")
             Return
         End If

@@ -36,7 +36,7 @@ Public Class GameTests
             Assert.Single(tones)
             Tap(f, CByte(tones(0)))
             Assert.Equal("001", f.lblScore1.Text)
-            Assert.Equal("001", f.lblHight1.Text)
+            Assert.Equal("001", f.lblHigh1.Text)
             Assert.Equal(2, NotesOn.Length)
             Assert.Equal(tones(0), NotesOn()(0))
 
@@ -65,7 +65,7 @@ Public Class GameTests
                 Assert.True(f.txtSpiel2.Text.Contains("Falsch: 0" & Environment.NewLine), f.txtSpiel2.Text & String.Join(",", NotesOn))
                 Assert.Matches("Sehr genau: \d x 10 Punkte", f.txtSpiel2.Text)
                 Assert.InRange(CInt(f.lblScore2.Text), 15, 30)
-                Assert.Equal(f.lblScore2.Text, f.lblHight2.Text)
+                Assert.Equal(f.lblScore2.Text, f.lblHigh2.Text)
                 Assert.Contains("Punkte: " & CInt(f.lblScore2.Text), f.txtSpiel2.Text)
 
                 Dim melody As MidiFile2 = CG.cMF
