@@ -846,8 +846,8 @@ Public Class CadenzoDLL
     ''' <summary>
     ''' Event receivers get the note number in msb and the velocity in lsb.
     ''' </summary>
-    Protected Overridable Sub OnMidiShortRecived(ByVal status As Byte, ByVal lsb As Byte, ByVal msb As Byte)
-        RaiseEvent MidiShortRecived(Me, status, lsb, msb)
+    Protected Overridable Sub OnMidiShortRecived(ByVal status As Byte, ByVal msb As Byte, ByVal lsb As Byte)
+        RaiseEvent MidiShortRecived(Me, status, msb, lsb)
     End Sub
 
     Protected Overridable Sub OnStopTonErreicht()

@@ -751,7 +751,7 @@ Public Class FrmMain
         End Try
     End Sub
 
-    Private Sub chkWdh_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkWdh2.CheckedChanged
+    Private Sub chkWdh2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkWdh2.CheckedChanged
         ' The music buttons stay locked while automatic repeat is on.
         grbMusic2.Enabled = Not chkWdh2.Checked
 
